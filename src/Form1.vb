@@ -106,7 +106,7 @@ Public Class Form1
 
                                 If col.ToLower = "path" Then hasPath = True
                                 If col.ToLower = "cue_times" Then ContainsCueData = True
-                                If col.ToLower = "start" Or col.ToLower = "intro" Or col.ToLower = "outro" Or col.ToLower = "loop_in" Or col.ToLower = "loop_out" Or col.ToLower = "hook_in" Or col.ToLower = "hook_out" Or col.ToLower = "next_start" Or col.ToLower = "end" Then
+                                If col.ToLower = "start" Or col.ToLower = "intro" Or col.ToLower = "outro" Or col.ToLower = "loop_in" Or col.ToLower = "loop_out" Or col.ToLower = "hook_in" Or col.ToLower = "hook_out" Or col.ToLower = "next_start" Or col.ToLower = "end" Or col.ToLower = "fade_in" Or col.ToLower = "fade_out" Then
                                     ContainsSeparateCue = True
                                 End If
                             Next
