@@ -24,4 +24,5 @@ CREATE TABLE songs (
 INSERT INTO songs (path, artist, title, album, cue_times, duration) VALUES
   ('C:\\Music\\First Song.mp3', 'Artist One', 'First Song', 'Album One', '&sta=1&xta=200&end=210&fin=0&fou=3', 199),
   ('C:\\Music\\Second Song.mp3', 'Artist Two', 'Second Song', 'Album Two', '&sta=0.5&int=12.5&xta=180.25&end=185&fin=0&fou=4', 179.75),
-  ('C:\\Music\\Third Song.mp3', 'Artist Three', 'Third Song', 'Album Three', '&sta=0&xta=150&end=152', 150);
+  ('C:\\Music\\Third Song.mp3', 'Artist Three', 'Third Song', 'Album Three', '&sta=0&xta=150&end=152', 150),
+  ('C:\\Music\\Fourth Song.mp3', 'Artist Four', 'Fourth Song', 'Album Four', '&sta=1&xta=200&end=210&fin=0&fou=3', 199);
