@@ -511,28 +511,26 @@ Public Class Form1
 
         rows = sq.MysqlQuery("SELECT `ID`, `path`, `cue_times` FROM `songs`;", ds)
 
-        If rows > 0 Then
-            Dim i As Integer
-            For j = 0 To tbl.Rows.Count - 1
-                Dim found As Boolean = False
-                For i = 0 To rows - 1
-                    If System.IO.Path.GetFileNameWithoutExtension(ds.Tables(0).Rows(i).Item("path").ToString) = System.IO.Path.GetFileNameWithoutExtension(tbl.Rows(j).Item("path").ToString) Then
-                        tbl.Rows(j).Item("path") = ds.Tables(0).Rows(i).Item("path").ToString
-                        tbl.Rows(j).Item("old_cue_times") = ds.Tables(0).Rows(i).Item("cue_times").ToString
-                        tbl.Rows(j).Item("found") = ds.Tables(0).Rows(i).Item("ID").ToString
-                        found = True
-                        Exit For
-                    End If
-                Next
-
-                If Not found Then
-                    tbl.Rows(j).Item("found") = 0
-                    tbl.Rows(j).Item("old_cue_times") = "&"
-                    invalidTracks += 1
+        Dim i As Integer
+        For j = 0 To tbl.Rows.Count - 1
+            Dim found As Boolean = False
+            For i = 0 To rows - 1
+                If System.IO.Path.GetFileNameWithoutExtension(ds.Tables(0).Rows(i).Item("path").ToString) = System.IO.Path.GetFileNameWithoutExtension(tbl.Rows(j).Item("path").ToString) Then
+                    tbl.Rows(j).Item("path") = ds.Tables(0).Rows(i).Item("path").ToString
+                    tbl.Rows(j).Item("old_cue_times") = ds.Tables(0).Rows(i).Item("cue_times").ToString
+                    tbl.Rows(j).Item("found") = ds.Tables(0).Rows(i).Item("ID").ToString
+                    found = True
+                    Exit For
                 End If
-                BackgroundWorker1.ReportProgress(j)
             Next
-        End If
+
+            If Not found Then
+                tbl.Rows(j).Item("found") = 0
+                tbl.Rows(j).Item("old_cue_times") = "&"
+                invalidTracks += 1
+            End If
+            BackgroundWorker1.ReportProgress(j)
+        Next
         ds.Dispose()
 
         rows = 0

@@ -137,4 +137,20 @@ Public Class Tracks
             Assert.NotEqual("Changed", Song(1)("title"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub OpenAndUpdateWithAnEmptySongsTableFindNoFile()
+        Dim sq As New MysqlClass
+        sq.SQLInsert("RENAME TABLE `songs` TO `songs_kept`; CREATE TABLE `songs` LIKE `songs_kept`;")
+        Try
+            Using f = Start()
+                Open(f, Csv("empty.csv", "path,start", "First Song.mp3,1"))
+                Assert.Equal("Warning: not found in database 1 files!", CType(Member(f, "lbStatus"), ToolStripStatusLabel).Text)
+                Click(f, "UpdateDatabaseToolStripMenuItem")
+                Assert.Equal({"File not found! First Song.mp3", "Operation was completed."}, Messages)
+            End Using
+        Finally
+            sq.SQLInsert("DROP TABLE `songs`; RENAME TABLE `songs_kept` TO `songs`;")
+        End Try
+    End Sub
 End Class
