@@ -144,6 +144,9 @@ Public Class Form1
                 tbl.Columns.Add(New DataColumn("found", GetType(String)))
 
                 invalidTracks = 0
+                OpenToolStripMenuItem.Enabled = False
+                ValueSeparatorToolStripMenuItem.Enabled = False
+                UpdateDatabaseToolStripMenuItem.Enabled = False
                 BackgroundWorker1.RunWorkerAsync()
             End If
 
@@ -543,6 +546,9 @@ Public Class Form1
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
         ToolStripProgressBar1.Value = 0
+        OpenToolStripMenuItem.Enabled = True
+        ValueSeparatorToolStripMenuItem.Enabled = True
+        UpdateDatabaseToolStripMenuItem.Enabled = True
         If invalidTracks > 0 Then
             lbStatus.Text = "Warning: not found in database " & invalidTracks & " files!"
         Else

@@ -134,6 +134,10 @@ Public Class Tracks
             Open(f, Csv("errors.csv", "path,bogus,title", "First Song.mp3,x,Changed"), DialogResult.No)
             Click(f, "UpdateDatabaseToolStripMenuItem")
             Assert.Equal("The selected file contains errors. Please fix them first!", Messages.Last())
+            ' Update clicked while Open still looks the rows up does nothing.
+            AddHandler CType(Member(f, "BackgroundWorker1"), ComponentModel.BackgroundWorker).ProgressChanged, Sub() Click(f, "UpdateDatabaseToolStripMenuItem")
+            Open(f, Csv("busy.csv", "path,title,start", "First Song.mp3,Changed,1"))
+            Assert.Equal(4, Messages.Count)
             Assert.NotEqual("Changed", Song(1)("title"))
         End Using
     End Sub
