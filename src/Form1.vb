@@ -258,7 +258,7 @@ Public Class Form1
                             Case "date_played", "artist_played", "start_date", "end_date", "tdate_played", "tartist_played"
                                 Dim dt_ As DateTime = Nothing
                                 Try
-                                    dt_ = CDate(CDate(tbl.Rows(i).Item(j).ToString).ToString("yyyy-MM-dd HH:mm:ss"))
+                                    dt_ = CDate(tbl.Rows(i).Item(j).ToString)
                                 Catch ex As Exception
 
                                 End Try
