@@ -1,4 +1,4 @@
-''' <summary>Jobs that read and write the stand-in database: loading, opening, editing and updating.</summary>
+''' <summary>Tests that read and write the stand-in database: loading, opening, editing and updating.</summary>
 Public Class Tracks
     Private Shared Function Song(id As Integer) As DataRow
         Dim ds As New DataSet

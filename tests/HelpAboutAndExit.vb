@@ -1,4 +1,4 @@
-Public Class Jobs
+Public Class HelpAboutAndExit
     <Fact>
     Public Sub HelpWindowShowsHelpAndColumnNames()
         Using f = Start()
